@@ -310,12 +310,12 @@ Public Class Bin5
             'RoulettePic UPDATE
             RouletteGrph.Clear(Color.Empty)
 
-            ' Shows the three numbers below the result, 200, 300 then 400 ms apart. Below 1 it
-            ' shows 76 minus the step instead: for 2 the frames are 73, 74, 01, then 02.
+            ' Shows the three numbers below the result, 200, 300 then 400 ms apart. Below 1 they
+            ' wrap round from 75: for 2 the frames are 74, 75, 01, then 02.
             If iNum - iCnt >= 1 Then
                 RouletteGrph.DrawString((iNum - iCnt).ToString("00"), Fnt, Brushes.Blue, 0.0F, 0.0F)
             Else
-                RouletteGrph.DrawString((76 - iCnt).ToString("00"), Fnt, Brushes.Blue, 0.0F, 0.0F)
+                RouletteGrph.DrawString((75 + iNum - iCnt).ToString("00"), Fnt, Brushes.Blue, 0.0F, 0.0F)
             End If
 
             'RoulettePic描画
