@@ -1,7 +1,7 @@
 Public Class Bin5
 
     Dim Pfc As System.Drawing.Text.PrivateFontCollection
-    Dim nint As IntPtr
+    Dim FontPtr As IntPtr
     Dim Fnt As Font
     Dim Fnt2 As Font
     Dim Canvas As Bitmap
@@ -54,10 +54,10 @@ Public Class Bin5
         ' first. The collection reads that memory while the fonts are in use, so it is freed only
         ' when the form closes.
         Dim bytes As Byte() = My.Resources.SevenSeg()
-        nint = System.Runtime.InteropServices.Marshal.AllocHGlobal( _
+        FontPtr = System.Runtime.InteropServices.Marshal.AllocHGlobal( _
          System.Runtime.InteropServices.Marshal.SizeOf(GetType(Byte)) * bytes.Length)
-        System.Runtime.InteropServices.Marshal.Copy(bytes, 0, nint, bytes.Length)
-        Pfc.AddMemoryFont(nint, bytes.Length)
+        System.Runtime.InteropServices.Marshal.Copy(bytes, 0, FontPtr, bytes.Length)
+        Pfc.AddMemoryFont(FontPtr, bytes.Length)
         Fnt = New System.Drawing.Font(Pfc.Families(0), 128 * dZoomSize)
         Fnt2 = New System.Drawing.Font(Pfc.Families(0), 12 * dZoomSize)
 
@@ -229,7 +229,7 @@ Public Class Bin5
         RouletteGrph.Dispose()
         SuListGrph.Dispose()
         Player.Dispose()
-        System.Runtime.InteropServices.Marshal.FreeHGlobal(nint)
+        System.Runtime.InteropServices.Marshal.FreeHGlobal(FontPtr)
 
     End Sub
     Private Sub RouletteBtn_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RouletteBtn.Click
