@@ -40,7 +40,6 @@ Public Class Bin5
 
     Private Sub Bin5_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Dim iInitNum As Integer = 0
-        Dim sStr As String = ""
 
         '表示サイズ調整
         Call ZoomSize()
@@ -379,7 +378,6 @@ Public Class Bin5
 
         Dim result As DialogResult
         Dim iNumInit As Integer = 0
-        Dim sStr As String = ""
 
         ' Cancel is the default button, so pressing Enter does not clear the draw.
         result = MessageBox.Show("リセットしますがよろしいですか？", _
