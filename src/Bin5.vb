@@ -112,7 +112,7 @@ Public Class Bin5
         Me.Location = Pnt
 
         Rect = Screen.GetWorkingArea(Pnt)
-        dRate = CDbl(Rect.Width) / CDbl(Rect.Height)
+        dRate = Rect.Width / Rect.Height
 
         If dRate <= RATIOBAR Then
             dZoomSize = Rect.Width / Me.Width
@@ -125,8 +125,8 @@ Public Class Bin5
 
         ' Width comes from the wide-layout constant, not the current width, so the form always
         ' opens wide and bFormSize starts true to match.
-        Me.Width = CInt(CDbl(APPSIZEX2BAR) * dZoomSize)
-        Me.Height = CInt(CDbl(Me.Height) * dZoomSize)
+        Me.Width = CInt(APPSIZEX2BAR * dZoomSize)
+        Me.Height = CInt(Me.Height * dZoomSize)
 
 
 
@@ -525,12 +525,12 @@ Public Class Bin5
         ' which begins at x 275 before scaling.
         If bFormSize = True Then
             'サイズ表示（不要ボタン非表示）
-            Me.Width = CInt(CDbl(APPSIZEX1) * dZoomSize)
+            Me.Width = CInt(APPSIZEX1 * dZoomSize)
             bFormSize = False
             ListBtn.Text = ">"
         Else
             'サイズ表示（全ボタン表示）
-            Me.Width = CInt(CDbl(APPSIZEX2BAR) * dZoomSize)
+            Me.Width = CInt(APPSIZEX2BAR * dZoomSize)
             bFormSize = True
             ListBtn.Text = "<"
         End If
