@@ -1,5 +1,5 @@
 ''' <summary>
-''' One test a job of the Bin5 form, created as My.MyApplication creates it and driven through its
+''' Tests of the Bin5 form, created as My.MyApplication creates it and driven through its
 ''' own controls. Timers tick only while the test pumps messages, so every wait goes through Pump.
 ''' </summary>
 Public Class Bin5Tests
